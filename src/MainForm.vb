@@ -1,0 +1,95 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The Finally block makes sure the base Form is disposed even if disposing the
+        ' component container throws.
+        Try
+            ' Components are released only on an explicit Dispose call. When disposing is
+            ' False the call comes from finalization, where these managed objects must not be
+            ' touched. components stays Nothing when no component on the form needed a
+            ' container.
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            ' This must run on every path, or the window handle and child controls would
+            ' outlive the form.
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents RenderBlur As System.Windows.Forms.TrackBar
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents WindowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GeneralToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TextureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShadowsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BorderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RendererToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenderFontToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FontItalic As System.Windows.Forms.CheckBox
+    Friend WithEvents FontBold As System.Windows.Forms.CheckBox
+    Friend WithEvents FontUnderline As System.Windows.Forms.CheckBox
+    Friend WithEvents FontStrikeOut As System.Windows.Forms.CheckBox
+    Friend WithEvents PreviewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TransparentBackgroundToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WhiteBackgroundToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BlackBackgroundToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewShadowRect As System.Windows.Forms.CheckBox
+    Friend WithEvents ViewBorderRect As System.Windows.Forms.CheckBox
+    Friend WithEvents ViewFaceRect As System.Windows.Forms.CheckBox
+    Friend WithEvents FontTip As System.Windows.Forms.ToolTip
+    Friend WithEvents PnlExportSettings As System.Windows.Forms.Panel
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents ExportSizer As Global.FontMachine.sizer
+    Friend WithEvents ButFullfont As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents ButNumbers As System.Windows.Forms.Button
+    Friend WithEvents ButUppercase As System.Windows.Forms.Button
+    Friend WithEvents ButLowercase As System.Windows.Forms.Button
+    Friend WithEvents ExportText As System.Windows.Forms.TextBox
+    Friend WithEvents IncludedFontsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CmbRenderStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Panel25 As System.Windows.Forms.Panel
+    Friend WithEvents RenderMojoFontToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CmbTexturePack As System.Windows.Forms.ComboBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+
+    ''' <summary>
+    ''' Dim at class level declares a Private field. These Boolean flags start as False until
+    ''' code sets them.
+    ''' </summary>
+    Dim RenderPending As Boolean
+    Dim doingDraw As Boolean
+
+    Dim NextSave As Boolean
+    ''' <summary>
+    ''' NextFile and NextFormat start as Nothing, so reading them is only meaningful after they
+    ''' have been assigned.
+    ''' </summary>
+    Dim NextFile As String
+    Dim NextFormat As System.Drawing.Imaging.ImageFormat
+
+    ''' <summary>
+    ''' Dbg is Nothing until an instance is assigned, so any member access before that throws a
+    ''' NullReferenceException.
+    ''' </summary>
+    Dim Dbg As Debugform
+
+    Dim _isdemo As Boolean
+
+    ''' <summary>
+    ''' Fonts is Nothing until a Hashtable is assigned, and a lookup before that throws. A
+    ''' Hashtable holds keys and values as Object, so values read back need a cast. Reading a
+    ''' missing key returns Nothing rather than throwing.
+    ''' </summary>
+    Dim Fonts As Hashtable
+End Class
