@@ -5,6 +5,32 @@ Partial Class MainForm
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
+    ''' Fills the font list, the render styles (in the order GetTextRenderMode reads them) and the
+    ''' page sizes, and starts with a font, size and text so that the preview has something to show.
+    ''' </summary>
+    Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        Me.Icon = My.Resources.Sistema_Fuente
+        Dbg = New Debugform
+        Fonts = New Hashtable
+        For Each Family As FontFamily In FontFamily.Families
+            CmbFont.Items.Add(Family.Name)
+            ' A family without a regular style cannot build a Font; its item is then drawn in the
+            ' combo's own font.
+            Try
+                Fonts(Family.Name) = New Font(Family, 16, FontStyle.Regular, GraphicsUnit.Pixel)
+            Catch
+            End Try
+        Next
+        CmbRenderStyle.Items.AddRange(New Object() {"Antialias grid fit", "ClearType grid fit", "Single bit per pixel grid fit", "Antialias", "ClearType", "System default", "Single bit per pixel"})
+        CmbRenderStyle.SelectedIndex = 0
+        CmbTexturePack.Items.AddRange(New Object() {256, 512, 1024, 2048})
+        CmbTexturePack.SelectedIndex = 1
+        Panel1.Font = New Font(FontFamily.GenericSansSerif, Convert.ToSingle(NumFontSize.Value), FontStyle.Regular, GraphicsUnit.Pixel)
+        CmbFont.SelectedItem = Panel1.Font.FontFamily.Name
+        PrevText.Text = "Font Machine"
+    End Sub
+
+    ''' <summary>
     ''' Blurs by shrinking the image by the factor "narrower" and stretching it back, so
     ''' interpolation smears the detail. For example, 400x200 with narrower 4 becomes 100x50 and is
     ''' redrawn at 400x200. If Rendersize is given, only its RenderedRect is scaled, and the result
@@ -547,49 +573,49 @@ Partial Class MainForm
         Render()
     End Sub
 
-    Private Sub RenderBlur_Scroll(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RenderBlur_Scroll(ByVal sender As Object, ByVal e As EventArgs) Handles RenderBlur.Scroll
         InfoTip.SetToolTip(RenderBlur, "Post-Render blur: " & RenderBlur.Value)
         InfoTip.Active = True
         Render()
 
     End Sub
 
-    Private Sub GeneralToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub GeneralToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles GeneralToolStripMenuItem.Click
         If GeneralSizer.Expanded = False Then
             GeneralSizer.Expanded = True
         End If
         SplitContainer1.Panel1.ScrollControlIntoView(GeneralSizer)
     End Sub
 
-    Private Sub TextureToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TextureToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TextureToolStripMenuItem.Click
         If TextureSizer.Expanded = False Then
             TextureSizer.Expanded = True
         End If
         SplitContainer1.Panel1.ScrollControlIntoView(TextureSizer)
     End Sub
 
-    Private Sub ShadowsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShadowsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ShadowsToolStripMenuItem.Click
         If ShadowSizer.Expanded = False Then
             ShadowSizer.Expanded = True
         End If
         SplitContainer1.Panel1.ScrollControlIntoView(ShadowSizer)
     End Sub
 
-    Private Sub BorderToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub BorderToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BorderToolStripMenuItem.Click
         If BorderSizer.Expanded = False Then
             BorderSizer.Expanded = True
         End If
         SplitContainer1.Panel1.ScrollControlIntoView(BorderSizer)
     End Sub
 
-    Private Sub RendererToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RendererToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles RendererToolStripMenuItem.Click
         If RendererSizer.Expanded = False Then
             RendererSizer.Expanded = True
         End If
         SplitContainer1.Panel1.ScrollControlIntoView(RendererSizer)
     End Sub
 
-    Private Sub RenderToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RenderToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles RenderToolStripMenuItem.Click
         If isdemo = True Then
             MsgBox("Not available on the DEMO version")
             Exit Sub
@@ -625,5 +651,155 @@ Partial Class MainForm
             End Select
             Render()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Draws the preview: the background chosen in the Preview menu, then the shadow, border and
+    ''' face layers, each rendered into a transparent bitmap the size of Panel1, then the outlines
+    ''' asked for. A pending Render request also writes the layers alone to NextFile.
+    ''' </summary>
+    Private Sub Panel1_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles Panel1.Paint
+        doingDraw = True
+        Dim ShadowSize As RenderedImageSize = Nothing
+        Dim BorderSize As RenderedImageSize = Nothing
+        Dim FaceSize As RenderedImageSize = Nothing
+        ' Listed bottom to top.
+        Dim Layers As New List(Of Bitmap)
+        If DropShadow.Checked = True Then Layers.Add(RenderLayer(MojoPacker.eCharKind.Shadow, PrevText.Text, Panel1.Size, ShadowSize))
+        If DrawBorder.Checked = True Then Layers.Add(RenderLayer(MojoPacker.eCharKind.Border, PrevText.Text, Panel1.Size, BorderSize))
+        Layers.Add(RenderLayer(MojoPacker.eCharKind.Face, PrevText.Text, Panel1.Size, FaceSize))
+
+        If TransparentBackgroundToolStripMenuItem.Checked = True Then
+            Dim Tile As New TextureBrush(My.Resources.fondo)
+            e.Graphics.FillRectangle(Tile, Panel1.ClientRectangle)
+            Tile.Dispose()
+        ElseIf BlackBackgroundToolStripMenuItem.Checked = True Then
+            e.Graphics.Clear(Color.Black)
+        Else
+            e.Graphics.Clear(Color.White)
+        End If
+        For Each Layer As Bitmap In Layers
+            e.Graphics.DrawImageUnscaled(Layer, 0, 0)
+        Next
+        If ViewShadowRect.Checked = True And ShadowSize IsNot Nothing Then e.Graphics.DrawRectangle(Pens.Blue, ShadowSize.RenderedRect)
+        If ViewBorderRect.Checked = True And BorderSize IsNot Nothing Then e.Graphics.DrawRectangle(Pens.Red, BorderSize.RenderedRect)
+        If ViewFaceRect.Checked = True Then e.Graphics.DrawRectangle(Pens.Lime, FaceSize.RenderedRect)
+
+        If NextSave = True Then
+            NextSave = False
+            Dim Composed As New Bitmap(Panel1.Width, Panel1.Height, Imaging.PixelFormat.Format32bppArgb)
+            Dim g As Graphics = Graphics.FromImage(Composed)
+            For Each Layer As Bitmap In Layers
+                g.DrawImageUnscaled(Layer, 0, 0)
+            Next
+            g.Dispose()
+            Try
+                Composed.Save(NextFile, NextFormat)
+                Status.Text = "Saved " & NextFile
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
+            Composed.Dispose()
+        End If
+        For Each Layer As Bitmap In Layers
+            Layer.Dispose()
+        Next
+        doingDraw = False
+    End Sub
+
+    ''' <summary>
+    ''' Renders one layer of Text into a new transparent bitmap of LayerSize, then applies the
+    ''' Renderer section's mosaic and blur to it, so that the preview and the font export match.
+    ''' </summary>
+    Private Function RenderLayer(ByVal Kind As MojoPacker.eCharKind, ByVal Text As String, ByVal LayerSize As Size, ByRef RenderSize As RenderedImageSize, Optional ByVal BackgroundRendering As Boolean = False) As Bitmap
+        Dim Layer As New Bitmap(LayerSize.Width, LayerSize.Height, Imaging.PixelFormat.Format32bppArgb)
+        Select Case Kind
+            Case MojoPacker.eCharKind.Shadow
+                RenderShadow(Text, Layer, RenderSize, BackgroundRendering)
+            Case MojoPacker.eCharKind.Border
+                RenderBorder(Text, Layer, RenderSize, BackgroundRendering)
+            Case Else
+                RenderFace(Text, Layer, RenderSize, BackgroundRendering)
+        End Select
+        If MosaicSize.Value > 1 Then DoBlur(Layer, MosaicSize.Value, InterpolationMode.NearestNeighbor, RenderSize)
+        If RenderBlur.Value > 1 Then DoBlur(Layer, RenderBlur.Value, InterpolationMode.HighQualityBicubic, RenderSize)
+        Return Layer
+    End Function
+
+    ''' <summary>
+    ''' Draws the text centred in ImageBitmap with the texture, or else with a vertical gradient from
+    ''' ColorSel1 at the top to ColorSel2 at the bottom, passing their mix where ColBalance sets.
+    ''' RenderSize is created if it is Nothing and returns the region that was painted.
+    ''' </summary>
+    Public Function RenderFace(ByVal Text As String, ByRef ImageBitmap As Bitmap, ByRef RenderSize As RenderedImageSize, Optional ByVal BackgroundRendering As Boolean = False) As Bitmap
+        Dim imgGraphics As Graphics = Graphics.FromImage(ImageBitmap)
+        Dim tx1 As Single = ImageBitmap.Width / 2
+        Dim ty1 As Single = ImageBitmap.Height / 2
+        imgGraphics.TextRenderingHint = GetTextRenderMode()
+        'Measure String.
+        Dim sizef As New SizeF(5000, 5000)
+        Dim tm1 As SizeF = imgGraphics.MeasureString(Text, Panel1.Font, sizef)
+        tx1 -= tm1.Width / 2
+        ty1 -= tm1.Height / 2
+        Dim tm2 As SizeF = imgGraphics.MeasureString(Text & Text, Panel1.Font)
+        Dim tx2 As Integer
+        If Text <> " " Then
+            tx2 = CInt((tm1.Width * 2) - tm2.Width)
+        Else
+            tx2 = 0
+        End If
+
+        Dim FaceBrush As Brush
+        If DrawTextured.Checked = True Then
+            FaceBrush = New TextureBrush(TexturePicture.BackgroundImage)
+        Else
+            Dim Gradient As New LinearGradientBrush(New PointF(0, ty1), New PointF(0, ty1 + tm1.Height), ColorSel1.Color, ColorSel2.Color)
+            Dim Blend As New ColorBlend(3)
+            Blend.Colors = New Color() {ColorSel1.Color, MixColors(ColorSel1.Color, ColorSel2.Color), ColorSel2.Color}
+            ' ColBalance runs from 1 to 99: the percentage of the height where the mix stands.
+            Blend.Positions = New Single() {0, ColBalance.Value / 100, 1}
+            Gradient.InterpolationColors = Blend
+            FaceBrush = Gradient
+        End If
+        imgGraphics.DrawString(Text, Panel1.Font, FaceBrush, tx1, ty1)
+        FaceBrush.Dispose()
+
+        If RenderSize Is Nothing = True Then
+            RenderSize = New RenderedImageSize
+        End If
+        RenderSize.DrawingOffset.X = 0
+        RenderSize.DrawingOffset.Y = 0
+        RenderSize.RenderedRect.X = tx1
+        RenderSize.RenderedRect.Y = ty1
+        RenderSize.RenderedRect.Width = CInt(tm1.Width) + 1
+        RenderSize.RenderedRect.Height = CInt(tm1.Height)
+        ' The advance width: the measured width less the padding that MeasureString adds.
+        RenderSize.DrawingWidth = CInt(tm1.Width) - tx2
+        imgGraphics.Dispose()
+        Return ImageBitmap
+    End Function
+
+    Private Sub FontStyle_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles FontBold.CheckedChanged, FontItalic.CheckedChanged, FontUnderline.CheckedChanged, FontStrikeOut.CheckedChanged
+        Dim Style As FontStyle = FontStyle.Regular
+        If FontBold.Checked = True Then Style = Style Or FontStyle.Bold
+        If FontItalic.Checked = True Then Style = Style Or FontStyle.Italic
+        If FontUnderline.Checked = True Then Style = Style Or FontStyle.Underline
+        If FontStrikeOut.Checked = True Then Style = Style Or FontStyle.Strikeout
+        Try
+            Panel1.Font = New Font(Panel1.Font.FontFamily.Name, Panel1.Font.Size, Style, GraphicsUnit.Pixel)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub BackgroundToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TransparentBackgroundToolStripMenuItem.Click, WhiteBackgroundToolStripMenuItem.Click, BlackBackgroundToolStripMenuItem.Click
+        TransparentBackgroundToolStripMenuItem.Checked = sender Is TransparentBackgroundToolStripMenuItem
+        WhiteBackgroundToolStripMenuItem.Checked = sender Is WhiteBackgroundToolStripMenuItem
+        BlackBackgroundToolStripMenuItem.Checked = sender Is BlackBackgroundToolStripMenuItem
+        Render()
+    End Sub
+
+    Private Sub ViewRect_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ViewFaceRect.CheckedChanged, ViewBorderRect.CheckedChanged, ViewShadowRect.CheckedChanged
+        Render()
     End Sub
 End Class

@@ -12,12 +12,16 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub LoadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadToolStripMenuItem.Click
         Dim Fic As New OpenFileDialog
-        Dim Reader As System.IO.BinaryReader
-        Dim FS As System.IO.FileStream
         Fic.Filter = "Font Machine Project|*.fmp"
         Fic.ShowDialog()
         If Fic.FileName = "" Then Exit Sub
-        FS = New IO.FileStream(Fic.FileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
+        LoadProject(Fic.FileName)
+    End Sub
+
+    Friend Sub LoadProject(ByVal FileName As String)
+        Dim Reader As System.IO.BinaryReader
+        Dim FS As System.IO.FileStream
+        FS = New IO.FileStream(FileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
         Reader = New IO.BinaryReader(FS)
         Dim Header As String = Reader.ReadString 'First string is the header&Version
         PrevText.Text = Reader.ReadString
@@ -73,11 +77,66 @@ Partial Public Class MainForm
         Render()
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
+        Dim Fic As New SaveFileDialog
+        Fic.Filter = "Font Machine Project|*.fmp"
+        Fic.ShowDialog()
+        If Fic.FileName = "" Then Exit Sub
+        SaveProject(Fic.FileName)
+    End Sub
+
+    ''' <summary>
+    ''' Writes the fields in the order and with the types that LoadProject reads them.
+    ''' </summary>
+    Friend Sub SaveProject(ByVal FileName As String)
+        Dim FS As New IO.FileStream(FileName, IO.FileMode.Create, IO.FileAccess.Write)
+        Dim Writer As New IO.BinaryWriter(FS)
+        Writer.Write("Font Machine Project 1.0")
+        Writer.Write(PrevText.Text)
+        Writer.Write(CmbFont.Text)
+        Writer.Write(CInt(NumFontSize.Value))
+        Writer.Write(New Byte() {ColorSel1.Color.A, ColorSel1.Color.R, ColorSel1.Color.G, ColorSel1.Color.B})
+        Writer.Write(New Byte() {ColorSel2.Color.A, ColorSel2.Color.R, ColorSel2.Color.G, ColorSel2.Color.B})
+        Writer.Write(ColBalance.Value)
+        Writer.Write(FontBold.Checked)
+        Writer.Write(FontItalic.Checked)
+        Writer.Write(FontUnderline.Checked)
+        Writer.Write(FontStrikeOut.Checked)
+        Writer.Write(TextureName.Text)
+        Writer.Write(DrawTextured.Checked)
+        Writer.Write(TrackBar1.Value)
+        Writer.Write(DropShadow.Checked)
+        Writer.Write(New Byte() {ShadowColor.Color.A, ShadowColor.Color.R, ShadowColor.Color.G, ShadowColor.Color.B})
+        Writer.Write(ShadowArea.Value)
+        Writer.Write(ShadowStrength.Value)
+        Writer.Write(ShadowYOffset.Value)
+        Writer.Write(ShadowXOffset.Value)
+        Writer.Write(ShadowBlur.Value)
+        Writer.Write(ShadowProjection.Value)
+        Writer.Write(DrawBorder.Checked)
+        Writer.Write(New Byte() {BorderColor.Color.A, BorderColor.Color.R, BorderColor.Color.G, BorderColor.Color.B})
+        Writer.Write(BorderWidth.Value)
+        Writer.Write(MosaicSize.Value)
+        Writer.Write(RenderBlur.Value)
+        Writer.Write(ExportText.Text)
+        Writer.Write(CmbRenderStyle.SelectedIndex)
+        Writer.Close()
+        FS.Close()
+    End Sub
+
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+        Me.Close()
+    End Sub
+
+    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
+        MsgBox(My.Application.Info.Title & " " & My.Application.Info.Version.ToString, MsgBoxStyle.Information, "About")
+    End Sub
+
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         ExportText.Text = ""
     End Sub
 
-    Private Sub ButFullfont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButFullfont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButFullfont.Click
         Dim Temp As String = ""
         ' Starts at 33 so space and control codes are left out; Chr maps 128 to 255 through the
         ' current ANSI code page.
@@ -87,7 +146,7 @@ Partial Public Class MainForm
         ExportText.Text = Temp
     End Sub
 
-    Private Sub ButLowercase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButLowercase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButLowercase.Click
         Dim Temp As String = ExportText.Text
         For i As Integer = 97 To 122
             ' A character is appended only if absent, so repeated clicks add no duplicates and
@@ -97,7 +156,7 @@ Partial Public Class MainForm
         ExportText.Text = Temp
     End Sub
 
-    Private Sub ButUppercase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButUppercase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButUppercase.Click
         Dim Temp As String = ExportText.Text
         For i As Integer = 65 To 90
             If InStr(Temp, Chr(i)) = 0 Then Temp = Temp & Chr(i)
@@ -105,7 +164,7 @@ Partial Public Class MainForm
         ExportText.Text = Temp
     End Sub
 
-    Private Sub ButNumbers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButNumbers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButNumbers.Click
         Dim Temp As String = ExportText.Text
         For i As Integer = 48 To 57
             If InStr(Temp, Chr(i)) = 0 Then Temp = Temp & Chr(i)
@@ -116,18 +175,18 @@ Partial Public Class MainForm
         ExportText.Text = Temp
     End Sub
 
-    Private Sub ExportText_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportText_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportText.LostFocus
         ' Spaces are removed, matching the character sets above, which never include a space.
         ExportText.Text = ExportText.Text.Replace(" ", "")
     End Sub
 
-    Private Sub IncludedFontsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub IncludedFontsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IncludedFontsToolStripMenuItem.Click
         ' Expand first so the scroll brings the full control into view.
         If ExportSizer.Expanded = False Then ExportSizer.Expanded = True
         SplitContainer1.Panel1.ScrollControlIntoView(ExportSizer)
     End Sub
 
-    Private Sub CmbRenderStyle_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbRenderStyle_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbRenderStyle.SelectedIndexChanged
         Render()
     End Sub
 
@@ -135,8 +194,99 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub RenderMojoFontToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RenderMojoFontToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RenderMojoFontToolStripMenuItem.Click
+        Dim Fic As New SaveFileDialog
+        Fic.Filter = "Packed font text file|*.txt"
+        Fic.ShowDialog()
+        If Fic.FileName = "" Then Exit Sub
+        RenderPackedFont(Fic.FileName)
+    End Sub
 
+    ''' <summary>
+    ''' Exports a space and each character of ExportText as face, border and shadow pieces. The
+    ''' pieces go left to right in rows onto pages of the size chosen in CmbTexturePack; each page is
+    ''' written as BaseName_P_N.png, and at the end the records of all pieces go to FileName.
+    ''' </summary>
+    Friend Sub RenderPackedFont(ByVal FileName As String)
+        Dim Packer As New MojoPacker
+        Dim Packed As New MojoPacker.Packedfont
+        Dim Page As New MojoPacker.PackPage
+        Page.BaseName = IO.Path.Combine(IO.Path.GetDirectoryName(FileName), IO.Path.GetFileNameWithoutExtension(FileName))
+        Dim PageSize As Integer = CInt(CmbTexturePack.SelectedItem)
+        Dim Buffer As New Bitmap(PageSize, PageSize, Imaging.PixelFormat.Format32bppArgb)
+        Dim Measure As Graphics = Graphics.FromImage(Buffer)
+        Dim X, Y, RowHeight As Integer
+        Dim Chars As String = " " & ExportText.Text
+        ' Room on each side of the glyph for the border, and for the shadow's offset, area and blur.
+        Dim Margin As Integer = BorderWidth.Value + Math.Max(Math.Abs(ShadowXOffset.Value), Math.Abs(ShadowYOffset.Value)) + ShadowArea.Value + ShadowBlur.Value + 2
+        Dim Progress As New Rendering
+        Progress.ProgressBar1.Maximum = Chars.Length
+        Progress.Show(Me)
+        For i As Integer = 0 To Chars.Length - 1
+            Dim Character As String = Chars.Substring(i, 1)
+            Progress.LblStatus.Text = "Character " & (i + 1) & " of " & Chars.Length & ": " & Character
+            Progress.ProgressBar1.Value = i
+            ' Lets the window repaint and its Cancel button be pressed.
+            Application.DoEvents()
+            If Progress.canceled = True Then Exit For
+            Dim tm As SizeF = Measure.MeasureString(Character, Panel1.Font)
+            Dim GlyphSize As New Size(CInt(tm.Width) + Margin * 2, CInt(tm.Height) + Margin * 2)
+            ' The face comes first: every record of the character carries its advance width.
+            Dim Kinds As New List(Of MojoPacker.eCharKind)
+            Kinds.Add(MojoPacker.eCharKind.Face)
+            If DrawBorder.Checked = True Then Kinds.Add(MojoPacker.eCharKind.Border)
+            If DropShadow.Checked = True Then Kinds.Add(MojoPacker.eCharKind.Shadow)
+            Dim CharWidth As Integer
+            For Each Kind As MojoPacker.eCharKind In Kinds
+                Dim RenderSize As RenderedImageSize = Nothing
+                Dim Glyph As Bitmap = RenderLayer(Kind, Character, GlyphSize, RenderSize, True)
+                If Kind = MojoPacker.eCharKind.Face Then CharWidth = RenderSize.DrawingWidth
+                Dim Piece As Bitmap = Glyph.Clone(Rectangle.Intersect(RenderSize.RenderedRect, New Rectangle(0, 0, Glyph.Width, Glyph.Height)), Imaging.PixelFormat.Format32bppArgb)
+                Glyph.Dispose()
+                If X + Piece.Width > PageSize Then
+                    X = 0
+                    Y += RowHeight
+                    RowHeight = 0
+                End If
+                If Y + Piece.Height > PageSize Then
+                    Packer.CloseBackImage(Buffer, Page.FileName)
+                    Buffer.Dispose()
+                    Buffer = New Bitmap(PageSize, PageSize, Imaging.PixelFormat.Format32bppArgb)
+                    Page.PageNumber += 1
+                    X = 0
+                    Y = 0
+                    RowHeight = 0
+                End If
+                Packer.StampImage(Buffer, Piece, X, Y)
+                Dim Record As New MojoPacker.PackedChar
+                Record.Kind = Kind
+                Record.CharNumber = AscW(Character)
+                Record.PackNum = Page.PageNumber
+                Record.PackSubRect = New Rectangle(X, Y, Piece.Width, Piece.Height)
+                Record.DrawingOffset = RenderSize.DrawingOffset
+                Record.DrawingSize = RenderSize.RenderedRect.Size
+                Record.DrawingCharWidth = CharWidth
+                Select Case Kind
+                    Case MojoPacker.eCharKind.Face
+                        Packed.Faces.Add(Record)
+                    Case MojoPacker.eCharKind.Border
+                        Packed.Borders.Add(Record)
+                    Case MojoPacker.eCharKind.Shadow
+                        Packed.Shadows.Add(Record)
+                End Select
+                X += Piece.Width
+                RowHeight = Math.Max(RowHeight, Piece.Height)
+                Piece.Dispose()
+            Next
+        Next
+        Measure.Dispose()
+        Progress.Close()
+        If Progress.canceled = False Then
+            Packer.CloseBackImage(Buffer, Page.FileName)
+            Packed.Save(FileName)
+            Status.Text = "Saved " & FileName
+        End If
+        Buffer.Dispose()
     End Sub
 End Class
 

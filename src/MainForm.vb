@@ -86,6 +86,12 @@ Partial Public Class MainForm
 
     Dim _isdemo As Boolean
 
+    Public ReadOnly Property isdemo() As Boolean
+        Get
+            Return _isdemo
+        End Get
+    End Property
+
     ''' <summary>
     ''' Fonts is Nothing until a Hashtable is assigned, and a lookup before that throws. A
     ''' Hashtable holds keys and values as Object, so values read back need a cast. Reading a
