@@ -623,34 +623,39 @@ Partial Class MainForm
         Dim dlg As New SaveFileDialog
         dlg.Filter = "PNG file|*.png|BMP file|*.bmp|EMF file|*.emf|Exif format|*.exif|GIF file|*.gif|Icon file|*.ico|Jpeg file|*.jpg|TIFF file|*.tiff|WMF file|*.wmf"
         dlg.ShowDialog()
-        ' Cancelling leaves FileName empty, and nothing happens. Nothing is written here: the
-        ' request is stored in NextSave, NextFile and NextFormat, and a render is queued.
-        If dlg.FileName <> "" Then
-            NextSave = True
-            NextFile = dlg.FileName
-            ' FilterIndex is 1-based and must follow the order of the entries in dlg.Filter.
-            Select Case dlg.FilterIndex
-                Case 1
-                    NextFormat = Drawing.Imaging.ImageFormat.Png
-                Case 2
-                    NextFormat = Drawing.Imaging.ImageFormat.Bmp
-                Case 3
-                    NextFormat = Drawing.Imaging.ImageFormat.Emf
-                Case 4
-                    NextFormat = Drawing.Imaging.ImageFormat.Exif
-                Case 5
-                    NextFormat = Drawing.Imaging.ImageFormat.Gif
-                Case 6
-                    NextFormat = Drawing.Imaging.ImageFormat.Icon
-                Case 7
-                    NextFormat = Drawing.Imaging.ImageFormat.Jpeg
-                Case 8
-                    NextFormat = Drawing.Imaging.ImageFormat.Tiff
-                Case 9
-                    NextFormat = Drawing.Imaging.ImageFormat.Wmf
-            End Select
-            Render()
-        End If
+        ' Cancelling leaves FileName empty, and nothing happens.
+        If dlg.FileName <> "" Then RenderToFile(dlg.FileName, dlg.FilterIndex)
+    End Sub
+
+    ''' <summary>
+    ''' Nothing is written here: the request is stored in NextSave, NextFile and NextFormat, and a
+    ''' render is queued; Panel1_Paint saves the image.
+    ''' </summary>
+    Friend Sub RenderToFile(ByVal FileName As String, ByVal FilterIndex As Integer)
+        NextSave = True
+        NextFile = FileName
+        ' FilterIndex is 1-based and must follow the order of the entries in dlg.Filter.
+        Select Case FilterIndex
+            Case 1
+                NextFormat = Drawing.Imaging.ImageFormat.Png
+            Case 2
+                NextFormat = Drawing.Imaging.ImageFormat.Bmp
+            Case 3
+                NextFormat = Drawing.Imaging.ImageFormat.Emf
+            Case 4
+                NextFormat = Drawing.Imaging.ImageFormat.Exif
+            Case 5
+                NextFormat = Drawing.Imaging.ImageFormat.Gif
+            Case 6
+                NextFormat = Drawing.Imaging.ImageFormat.Icon
+            Case 7
+                NextFormat = Drawing.Imaging.ImageFormat.Jpeg
+            Case 8
+                NextFormat = Drawing.Imaging.ImageFormat.Tiff
+            Case 9
+                NextFormat = Drawing.Imaging.ImageFormat.Wmf
+        End Select
+        Render()
     End Sub
 
     ''' <summary>

@@ -1,0 +1,24 @@
+Public Module MainWindowTests
+    Public Sub OpensWithFontListAndWindowMenuExpandsCollapsedSection()
+        Dim Form As MainForm = OpenMainForm()
+        Check(Form.CmbFont.Items.Count > 0 And Form.CmbFont.SelectedIndex >= 0, "the font list is empty or nothing is chosen")
+        Check(Form.CmbRenderStyle.Items.Count = 7, "there are not seven render styles")
+        Dim Expanded As Integer = Form.Panel17.Height
+        Form.TextureSizer.Expanded = False
+        Pump(Function() Form.Panel17.Height = Form.TextureSizer.Height)
+        Check(Form.Panel17.Height = Form.TextureSizer.Height, "the Texture section did not collapse")
+        Form.TextureToolStripMenuItem.PerformClick()
+        Pump(Function() Form.Panel17.Height = Expanded)
+        Check(Form.Panel17.Height = Expanded, "Window > Texture did not expand its section")
+    End Sub
+
+    Public Sub IncludedFontButtonsAddEachCharacterOnceAndClear()
+        Dim Form As MainForm = OpenMainForm()
+        Form.ButNumbers.PerformClick()
+        Form.ButUppercase.PerformClick()
+        Form.ButNumbers.PerformClick()
+        Check(Form.ExportText.Text = "0123456789.-,ABCDEFGHIJKLMNOPQRSTUVWXYZ", "unexpected set: " & Form.ExportText.Text)
+        Form.Button4.PerformClick()
+        Check(Form.ExportText.Text = "", "Clear left " & Form.ExportText.Text)
+    End Sub
+End Module
