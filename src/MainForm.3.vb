@@ -6,10 +6,6 @@ Imports System.ComponentModel
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Fields are read in one fixed order that must match the order the project file was written
-    ''' in; moving, adding or dropping a read shifts every later field.
-    ''' </summary>
     Private Sub LoadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadToolStripMenuItem.Click
         Dim Fic As New OpenFileDialog
         Fic.Filter = "Font Machine Project|*.fmp"
@@ -18,6 +14,10 @@ Partial Public Class MainForm
         LoadProject(Fic.FileName)
     End Sub
 
+    ''' <summary>
+    ''' Fields are read in one fixed order that must match the order the project file was written
+    ''' in; moving, adding or dropping a read shifts every later field.
+    ''' </summary>
     Friend Sub LoadProject(ByVal FileName As String)
         Dim Reader As System.IO.BinaryReader
         Dim FS As System.IO.FileStream
