@@ -214,7 +214,8 @@ Partial Public Class MainForm
         Page.BaseName = IO.Path.Combine(IO.Path.GetDirectoryName(FileName), IO.Path.GetFileNameWithoutExtension(FileName))
         Dim PageSize As Integer = CInt(CmbTexturePack.SelectedItem)
         Dim Buffer As New Bitmap(PageSize, PageSize, Imaging.PixelFormat.Format32bppArgb)
-        Dim Measure As Graphics = Graphics.FromImage(Buffer)
+        ' Measures on a bitmap of its own: Buffer is replaced at each new page.
+        Dim Measure As Graphics = Graphics.FromImage(New Bitmap(1, 1))
         Dim X, Y, RowHeight As Integer
         Dim Chars As String = " " & ExportText.Text
         ' Room on each side of the glyph for the border, and for the shadow's offset, area and blur.
