@@ -584,35 +584,35 @@ Partial Class MainForm
         If GeneralSizer.Expanded = False Then
             GeneralSizer.Expanded = True
         End If
-        SplitContainer1.Panel1.ScrollControlIntoView(GeneralSizer)
+        SplitContainer1.Panel1.ScrollControlIntoView(GeneralSizer.Parent)
     End Sub
 
     Private Sub TextureToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TextureToolStripMenuItem.Click
         If TextureSizer.Expanded = False Then
             TextureSizer.Expanded = True
         End If
-        SplitContainer1.Panel1.ScrollControlIntoView(TextureSizer)
+        SplitContainer1.Panel1.ScrollControlIntoView(TextureSizer.Parent)
     End Sub
 
     Private Sub ShadowsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ShadowsToolStripMenuItem.Click
         If ShadowSizer.Expanded = False Then
             ShadowSizer.Expanded = True
         End If
-        SplitContainer1.Panel1.ScrollControlIntoView(ShadowSizer)
+        SplitContainer1.Panel1.ScrollControlIntoView(ShadowSizer.Parent)
     End Sub
 
     Private Sub BorderToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BorderToolStripMenuItem.Click
         If BorderSizer.Expanded = False Then
             BorderSizer.Expanded = True
         End If
-        SplitContainer1.Panel1.ScrollControlIntoView(BorderSizer)
+        SplitContainer1.Panel1.ScrollControlIntoView(BorderSizer.Parent)
     End Sub
 
     Private Sub RendererToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles RendererToolStripMenuItem.Click
         If RendererSizer.Expanded = False Then
             RendererSizer.Expanded = True
         End If
-        SplitContainer1.Panel1.ScrollControlIntoView(RendererSizer)
+        SplitContainer1.Panel1.ScrollControlIntoView(RendererSizer.Parent)
     End Sub
 
     Private Sub RenderToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles RenderToolStripMenuItem.Click

@@ -183,7 +183,7 @@ Partial Public Class MainForm
     Private Sub IncludedFontsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IncludedFontsToolStripMenuItem.Click
         ' Expand first so the scroll brings the full control into view.
         If ExportSizer.Expanded = False Then ExportSizer.Expanded = True
-        SplitContainer1.Panel1.ScrollControlIntoView(ExportSizer)
+        SplitContainer1.Panel1.ScrollControlIntoView(ExportSizer.Parent)
     End Sub
 
     Private Sub CmbRenderStyle_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbRenderStyle.SelectedIndexChanged

@@ -125,5 +125,8 @@ Public Class sizer
                 End If
             End If
         End If
+        ' The scrolling panel can miss the last height step and keep a scroll range that stops
+        ' short of its end; a layout once the animation ends sets the range right.
+        If Timer1.Enabled = False Then Me.Parent.Parent.PerformLayout()
     End Sub
 End Class

@@ -10,6 +10,12 @@ Public Module MainWindowTests
         Form.TextureToolStripMenuItem.PerformClick()
         Pump(Function() Form.Panel17.Height = Expanded)
         Check(Form.Panel17.Height = Expanded, "Window > Texture did not expand its section")
+        Dim Settings As Panel = Form.SplitContainer1.Panel1
+        Pump(Function() Settings.DisplayRectangle.Bottom >= Form.PnlExportSettings.Bottom)
+        Check(Settings.DisplayRectangle.Bottom >= Form.PnlExportSettings.Bottom, "the scroll range stops short of Included fonts after a section collapsed and expanded")
+        Form.IncludedFontsToolStripMenuItem.PerformClick()
+        Pump(Function() Form.PnlExportSettings.Top >= 0 And Form.PnlExportSettings.Bottom <= Settings.ClientSize.Height)
+        Check(Form.PnlExportSettings.Top >= 0 And Form.PnlExportSettings.Bottom <= Settings.ClientSize.Height, "Window > Included fonts did not bring its whole section into view")
     End Sub
 
     Public Sub IncludedFontButtonsAddEachCharacterOnceAndClear()
