@@ -21,13 +21,19 @@ Public Class Kerning
     End Function
 
     <DllImport("gdi32.dll")>
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
+
+    <DllImport("gdi32.dll")>
     Private Shared Function GetTextCharacterExtra(<[In]> hdc As IntPtr) As Integer
         'the value that is char spacing 
     End Function
 
     Public Sub New()
         'test
-        GetKerningParis(New Font("Arial", 25, GraphicsUnit.Pixel), "abcdefghijklmnopqrstuvwxyx")
+        Using TestFont As New Font("Arial", 25, GraphicsUnit.Pixel)
+            GetKerningParis(TestFont, "abcdefghijklmnopqrstuvwxyx")
+        End Using
     End Sub
     Public Shared Function GetKerningPairs(font As Font) As IList(Of KERNINGPAIR)
         Dim kdata As KERNINGPAIR()
@@ -49,8 +55,10 @@ Public Class Kerning
                     Return Nothing
                 End If
             Finally
-                ' Puts the earlier font back into the DC before the Graphics object is disposed.
+                ' Puts the earlier font back into the DC before the Graphics object is disposed,
+                ' then deletes the handle that ToHfont created.
                 old = SelectObject(hdc, old)
+                DeleteObject(hFont)
             End Try
         End Using
     End Function
@@ -125,6 +133,7 @@ Public Class Kerning
                 Return fsizes
             Finally
                 old = SelectObject(hdc, old)
+                DeleteObject(hFont)
             End Try
         End Using
     End Function

@@ -69,6 +69,7 @@ Partial Class MainForm
         End If
 
         Dbg.BackgroundImage = bbmp
+        g.Dispose()
         g = Graphics.FromImage(membitmap)
         ' The source is wiped before the stretched copy is drawn back, so the sharp pixels do not
         ' show through the blurred ones.
@@ -131,7 +132,9 @@ Partial Class MainForm
                 ' Repaints the previously highlighted row with the unselected gradient before its
                 ' text is redrawn.
                 If LastBounds <> e.Bounds Then
-                    e.Graphics.FillRectangle(New LinearGradientBrush(New Point(0, e.Bounds.Y), New Point(0, e.Bounds.Y + e.Bounds.Height + 1), Color.White, Color.WhiteSmoke), LastBounds)
+                    Dim PlainBrush As New LinearGradientBrush(New Point(0, e.Bounds.Y), New Point(0, e.Bounds.Y + e.Bounds.Height + 1), Color.White, Color.WhiteSmoke)
+                    e.Graphics.FillRectangle(PlainBrush, LastBounds)
+                    PlainBrush.Dispose()
                 End If
                 If LastIndex <> -1 Then
                     Dim prevfr As Font = CmbFont.Font
@@ -151,7 +154,9 @@ Partial Class MainForm
                     e.Graphics.TextRenderingHint = TextRenderingHint.SystemDefault
                     ' Each row shows the name in its own face, then the name again in grey in the
                     ' combo's font, starting just past the measured width of the first rendering.
-                    e.Graphics.DrawString("  (" & CmbFont.Items(LastIndex) & ")", CmbFont.Font, New SolidBrush(Color.FromArgb(255, 100, 100, 100)), rc)
+                    Dim PrevGreyBrush As New SolidBrush(Color.FromArgb(255, 100, 100, 100))
+                    e.Graphics.DrawString("  (" & CmbFont.Items(LastIndex) & ")", CmbFont.Font, PrevGreyBrush, rc)
+                    PrevGreyBrush.Dispose()
                 End If
                 LastIndex = e.Index
                 LastBounds = e.Bounds
@@ -177,7 +182,8 @@ Partial Class MainForm
         e.Graphics.FillRectangle(SelectionBrush, e.Bounds)
         SelectionBrush.Dispose()
         e.DrawFocusRectangle()
-        LastIndex = e.Index
+        ' Only the highlighted row is remembered; any other row would be repainted by mistake.
+        If e.Index = CmbFont.SelectedIndex Then LastIndex = e.Index
         e.DrawFocusRectangle()
         If e.Index >= 0 Then
             e.Graphics.TextRenderingHint = TextRenderingHint.AntiAlias
@@ -186,7 +192,9 @@ Partial Class MainForm
             rc.X += MeasureLast
             rc.Width = rc.Width - MeasureLast
             e.Graphics.TextRenderingHint = TextRenderingHint.SystemDefault
-            e.Graphics.DrawString("  (" & CmbFont.Items(e.Index) & ")", CmbFont.Font, New SolidBrush(Color.FromArgb(255, 100, 100, 100)), rc)
+            Dim GreyBrush As New SolidBrush(Color.FromArgb(255, 100, 100, 100))
+            e.Graphics.DrawString("  (" & CmbFont.Items(e.Index) & ")", CmbFont.Font, GreyBrush, rc)
+            GreyBrush.Dispose()
         End If
 
     End Sub
@@ -280,6 +288,9 @@ Partial Class MainForm
 
 
         tg.Dispose()
+        tbmp.Dispose()
+        fr.Dispose()
+        scb.Dispose()
         If RenderSize Is Nothing = True Then
             RenderSize = New RenderedImageSize
         End If
@@ -384,6 +395,7 @@ Partial Class MainForm
         RenderSize.RenderedRect.Y = ty1 + RenderSize.DrawingOffset.Y
         RenderSize.RenderedRect.Width = CInt(tm1.Width + (size * 2)) + 1
         RenderSize.RenderedRect.Height = CInt(tm1.Height + (size * 2))
+        scb.Dispose()
         imgGraphics.Dispose()
         Return ImageBitmap
     End Function
@@ -551,7 +563,11 @@ Partial Class MainForm
             ' would otherwise leave partly empty.
             g.DrawImage(szbmp, 0, 0, ns.X + 1, ns.Y + 1)
             g.Dispose()
+            szbmp.Dispose()
+            ' The image that is replaced is released too: the first one was loaded from the file.
+            Dim Replaced As Image = TexturePicture.BackgroundImage
             TexturePicture.BackgroundImage = nbmp
+            Replaced.Dispose()
             Render()
         Else
             ' With no texture loaded, zoom has no meaning, and the slider snaps back to 100.

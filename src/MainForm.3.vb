@@ -23,57 +23,61 @@ Partial Public Class MainForm
         Dim FS As System.IO.FileStream
         FS = New IO.FileStream(FileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
         Reader = New IO.BinaryReader(FS)
-        Dim Header As String = Reader.ReadString 'First string is the header&Version
-        PrevText.Text = Reader.ReadString
-        CmbFont.Text = Reader.ReadString
-        ' A value outside a control's Minimum and Maximum throws, ending the load with later
-        ' fields unchanged.
-        NumFontSize.Value = Reader.ReadInt32
-        ' Arguments are evaluated left to right, so the four bytes are taken as alpha, red, green,
-        ' blue in that order.
-        ColorSel1.Color = Drawing.Color.FromArgb(Reader.ReadByte, Reader.ReadByte, Reader.ReadByte, Reader.ReadByte)
-        ColorSel2.Color = Drawing.Color.FromArgb(Reader.ReadByte, Reader.ReadByte, Reader.ReadByte, Reader.ReadByte)
-        ColBalance.Value = Reader.ReadInt32
-        FontBold.Checked = Reader.ReadBoolean
-        FontItalic.Checked = Reader.ReadBoolean
-        FontUnderline.Checked = Reader.ReadBoolean
-        FontStrikeOut.Checked = Reader.ReadBoolean
-        TextureName.Text = Reader.ReadString
+        ' The file is closed even when a field cannot be read or set.
         Try
-            ' A texture that fails to load is only reported; its path was already read, so the
-            ' following fields stay in step. "<None>" means no texture.
-            If TextureName.Text <> "<None>" Then TexturePicture.BackgroundImage = Bitmap.FromFile(TextureName.Text)
-        Catch ex As Exception
-            MsgBox(ex.Message)
+            Dim Header As String = Reader.ReadString 'First string is the header&Version
+            PrevText.Text = Reader.ReadString
+            CmbFont.Text = Reader.ReadString
+            ' A value outside a control's Minimum and Maximum throws, ending the load with later
+            ' fields unchanged.
+            NumFontSize.Value = Reader.ReadInt32
+            ' Arguments are evaluated left to right, so the four bytes are taken as alpha, red, green,
+            ' blue in that order.
+            ColorSel1.Color = Drawing.Color.FromArgb(Reader.ReadByte, Reader.ReadByte, Reader.ReadByte, Reader.ReadByte)
+            ColorSel2.Color = Drawing.Color.FromArgb(Reader.ReadByte, Reader.ReadByte, Reader.ReadByte, Reader.ReadByte)
+            ColBalance.Value = Reader.ReadInt32
+            FontBold.Checked = Reader.ReadBoolean
+            FontItalic.Checked = Reader.ReadBoolean
+            FontUnderline.Checked = Reader.ReadBoolean
+            FontStrikeOut.Checked = Reader.ReadBoolean
+            TextureName.Text = Reader.ReadString
+            Try
+                ' A texture that fails to load is only reported; its path was already read, so the
+                ' following fields stay in step. "<None>" means no texture.
+                If TextureName.Text <> "<None>" Then TexturePicture.BackgroundImage = Bitmap.FromFile(TextureName.Text)
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
+            DrawTextured.Checked = Reader.ReadBoolean
+            TrackBar1.Value = Reader.ReadInt32
+            ' Setting Value from code does not raise Scroll, so the handler is called directly to
+            ' apply the loaded value.
+            Me.TrackBar1_Scroll(TrackBar1, New System.EventArgs)
+            DropShadow.Checked = Reader.ReadBoolean
+            ShadowColor.Color = Drawing.Color.FromArgb(Reader.ReadByte, Reader.ReadByte, Reader.ReadByte, Reader.ReadByte)
+            ShadowArea.Value = Reader.ReadInt32
+            ShadowStrength.Value = Reader.ReadInt32
+            ShadowYOffset.Value = Reader.ReadInt32
+            ShadowXOffset.Value = Reader.ReadInt32
+            ShadowBlur.Value = Reader.ReadInt32
+            ShadowProjection.Value = Reader.ReadInt32
+            DrawBorder.Checked = Reader.ReadBoolean
+            BorderColor.Color = Drawing.Color.FromArgb(Reader.ReadByte, Reader.ReadByte, Reader.ReadByte, Reader.ReadByte)
+            BorderWidth.Value = Reader.ReadInt32
+            MosaicSize.Value = Reader.ReadInt32
+            RenderBlur.Value = Reader.ReadInt32
+            ' The export text and render style are optional at the end of the file; a file that stops
+            ' after the blur value leaves both as they were.
+            If Reader.BaseStream.Length <> Reader.BaseStream.Position Then
+                ExportText.Text = Reader.ReadString
+            End If
+            If Reader.BaseStream.Length <> Reader.BaseStream.Position Then
+                CmbRenderStyle.SelectedIndex = Reader.ReadInt32
+            End If
+        Finally
+            Reader.Close()
+            FS.Close()
         End Try
-        DrawTextured.Checked = Reader.ReadBoolean
-        TrackBar1.Value = Reader.ReadInt32
-        ' Setting Value from code does not raise Scroll, so the handler is called directly to
-        ' apply the loaded value.
-        Me.TrackBar1_Scroll(TrackBar1, New System.EventArgs)
-        DropShadow.Checked = Reader.ReadBoolean
-        ShadowColor.Color = Drawing.Color.FromArgb(Reader.ReadByte, Reader.ReadByte, Reader.ReadByte, Reader.ReadByte)
-        ShadowArea.Value = Reader.ReadInt32
-        ShadowStrength.Value = Reader.ReadInt32
-        ShadowYOffset.Value = Reader.ReadInt32
-        ShadowXOffset.Value = Reader.ReadInt32
-        ShadowBlur.Value = Reader.ReadInt32
-        ShadowProjection.Value = Reader.ReadInt32
-        DrawBorder.Checked = Reader.ReadBoolean
-        BorderColor.Color = Drawing.Color.FromArgb(Reader.ReadByte, Reader.ReadByte, Reader.ReadByte, Reader.ReadByte)
-        BorderWidth.Value = Reader.ReadInt32
-        MosaicSize.Value = Reader.ReadInt32
-        RenderBlur.Value = Reader.ReadInt32
-        ' The export text and render style are optional at the end of the file; a file that stops
-        ' after the blur value leaves both as they were.
-        If Reader.BaseStream.Length <> Reader.BaseStream.Position Then
-            ExportText.Text = Reader.ReadString
-        End If
-        If Reader.BaseStream.Length <> Reader.BaseStream.Position Then
-            CmbRenderStyle.SelectedIndex = Reader.ReadInt32
-        End If
-        Reader.Close()
-        FS.Close()
         Render()
     End Sub
 

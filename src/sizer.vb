@@ -80,12 +80,16 @@ Public Class sizer
 
         e.Graphics.DrawString(Me.text, Me.Font, TextBrush, 16, 0)
 
+        Dim ArrowFont As New Font("Marlett", 12, FontStyle.Regular)
         If Minimized = False Then
-            e.Graphics.DrawString("6", New Font("Marlett", 12, FontStyle.Regular), Brushes.Black, -2, 0)
+            e.Graphics.DrawString("6", ArrowFont, Brushes.Black, -2, 0)
         Else
-            e.Graphics.DrawString("4", New Font("Marlett", 12, FontStyle.Regular), Brushes.Black, -2, 0)
+            e.Graphics.DrawString("4", ArrowFont, Brushes.Black, -2, 0)
 
         End If
+        ArrowFont.Dispose()
+        LGB.Dispose()
+        TextBrush.Dispose()
 
     End Sub
 

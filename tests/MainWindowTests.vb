@@ -3,6 +3,16 @@ Public Module MainWindowTests
         Dim Form As MainForm = OpenMainForm()
         Check(Form.CmbFont.Items.Count > 0 And Form.CmbFont.SelectedIndex >= 0, "the font list is empty or nothing is chosen")
         Check(Form.CmbRenderStyle.Items.Count = 7, "there are not seven render styles")
+        ' A repaint of the open list draws other rows between draws of the highlighted one: only a
+        ' moved highlight may ask for another repaint.
+        Dim Repaints As Integer = 0
+        AddHandler Form.CmbFont.Invalidated, Sub() Repaints += 1
+        Dim DrawItem As Reflection.MethodInfo = GetType(ComboBox).GetMethod("OnDrawItem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim Canvas As Graphics = Graphics.FromImage(New Bitmap(300, 60))
+        For Each Row As Integer In {Form.CmbFont.SelectedIndex, Form.CmbFont.SelectedIndex + 1, Form.CmbFont.SelectedIndex}
+            DrawItem.Invoke(Form.CmbFont, {New DrawItemEventArgs(Canvas, Form.CmbFont.Font, New Rectangle(0, (Row - Form.CmbFont.SelectedIndex) * 20, 300, 20), Row, DrawItemState.None)})
+        Next
+        Check(Repaints = 0, "drawing the list again asked for " & Repaints & " more repaints")
         Dim Expanded As Integer = Form.Panel17.Height
         Form.TextureSizer.Expanded = False
         Pump(Function() Form.Panel17.Height = Form.TextureSizer.Height)
