@@ -9,7 +9,7 @@ Public Class Kerning
     Public Structure KERNINGPAIR
         Public wFirst As Short
         Public wSecond As Short
-        Public iKernelAmount As Integer
+        Public iKernAmount As Integer
     End Structure
 
     <DllImport("gdi32.dll", SetLastError:=True)>
@@ -32,7 +32,7 @@ Public Class Kerning
     Public Sub New()
         'test
         Using TestFont As New Font("Arial", 25, GraphicsUnit.Pixel)
-            GetKerningParis(TestFont, "abcdefghijklmnopqrstuvwxyx")
+            GetKerningPairs(TestFont, "abcdefghijklmnopqrstuvwxyx")
         End Using
     End Sub
     Public Shared Function GetKerningPairs(font As Font) As IList(Of KERNINGPAIR)
@@ -63,9 +63,9 @@ Public Class Kerning
         End Using
     End Function
 
-    Public Shared Function GetKerningParis(Font As Font, text As String) As IList(Of KERNINGPAIR)
+    Public Shared Function GetKerningPairs(Font As Font, text As String) As IList(Of KERNINGPAIR)
 
-        Dim pirs As New List(Of KERNINGPAIR)
+        Dim pairs As New List(Of KERNINGPAIR)
         Dim allPairs = GetKerningPairs(Font)
 
         ' GetKerningPairs returns Nothing when the font has no pairs; the result is then an empty
@@ -77,8 +77,8 @@ Public Class Kerning
                 If text.LastIndexOf(ChrW(pair.wFirst)) >= 0 Then
                     If text.LastIndexOf(ChrW(pair.wSecond)) >= 0 Then
 
-                        If pair.iKernelAmount <> 0 Then
-                            pirs.Add(pair)
+                        If pair.iKernAmount <> 0 Then
+                            pairs.Add(pair)
                         End If
                     End If
 
@@ -88,7 +88,7 @@ Public Class Kerning
             Next
         End If
 
-        Return pirs
+        Return pairs
 
 
     End Function
