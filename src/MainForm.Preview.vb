@@ -409,7 +409,7 @@ Partial Class MainForm
         Render()
 
     End Sub
-    Private Sub ShadowSize_Scroll(ByVal sender As Object, ByVal e As EventArgs) Handles ShadowBlur.Scroll
+    Private Sub ShadowBlur_Scroll(ByVal sender As Object, ByVal e As EventArgs) Handles ShadowBlur.Scroll
         InfoTip.SetToolTip(ShadowBlur, "Shadow blur:" & ShadowBlur.Value)
         InfoTip.Active = True
         Render()
