@@ -101,7 +101,7 @@ Public Class Kerning
             ' and the loop goes on.
             Try
                 Using font As New Font(fontfam, 25)
-                    Dim kerningPairs = GetKerningPairs(font)
+                    GetKerningPairs(font)
                 End Using
             Catch ex As Exception
 

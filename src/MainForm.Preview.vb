@@ -242,7 +242,6 @@ Partial Class MainForm
         ' Centres the text. For example, an 800 wide bitmap with text 200 wide gives tx1 = 300.
         tx1 -= tm1.Width / 2
         ty1 -= tm1.Height / 2
-        Dim projf As Single = ShadowProjection.Value / 10
         ' Every stamp adds alpha, so the per-stamp alpha is the strength divided by the area.
         ' Strength 200 with area 4 gives alpha 50 on each of 81 stamps. The quotient must be 0 to
         ' 255 for FromArgb to accept it. An area of 0 gives infinity, which CInt rejects with an
@@ -250,20 +249,13 @@ Partial Class MainForm
         Dim scb As New SolidBrush(Color.FromArgb(CInt(ShadowStrength.Value / ShadowArea.Value), ShadowColor.Color.R, ShadowColor.Color.G, ShadowColor.Color.B))
         Dim sx As Integer = ShadowXOffset.Value
         Dim sy As Integer = ShadowYOffset.Value
-        Dim fr As New Font(Panel1.Font.FontFamily.Name, Panel1.Font.Size + 0, Panel1.Font.Style, GraphicsUnit.Pixel)
+        Dim fr As New Font(Panel1.Font.FontFamily.Name, Panel1.Font.Size, Panel1.Font.Style, GraphicsUnit.Pixel)
         Dim bbox As Integer = ShadowArea.Value
         ' The text is rendered once into this bitmap and the bitmap is stamped, instead of calling
         ' DrawString for every offset.
         Dim tbmp As New Bitmap(CInt(tm1.Width + 1), CInt(tm1.Height + 1), Imaging.PixelFormat.Format32bppArgb)
         Dim tg As Graphics = Graphics.FromImage(tbmp)
         tg.TextRenderingHint = GetTextRenderMode()
-        Dim tm2 As SizeF = imgGraphics.MeasureString(Text & Text, Panel1.Font)
-        Dim tx2 As Integer
-        If Text <> " " Then
-            tx2 = CInt((tm1.Width * 2) - tm2.Width)
-        Else
-            tx2 = 0
-        End If
         tg.DrawString(Text, fr, scb, 0, 0)
         imgGraphics.CompositingQuality = Drawing2D.CompositingQuality.HighSpeed
         Dim a As Integer
@@ -358,13 +350,6 @@ Partial Class MainForm
         Dim tm1 As SizeF = imgGraphics.MeasureString(Text, Panel1.Font, sizef)
         tx1 -= tm1.Width / 2
         ty1 -= tm1.Height / 2
-        Dim tm2 As SizeF = imgGraphics.MeasureString(Text & Text, Panel1.Font)
-        Dim tx2 As Integer
-        If Text <> " " Then
-            tx2 = CInt((tm1.Width * 2) - tm2.Width)
-        Else
-            tx2 = 0
-        End If
 
         Dim size As Integer = BorderWidth.Value
         Dim scb As New SolidBrush(BorderColor.Color)
