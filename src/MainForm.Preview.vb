@@ -54,7 +54,7 @@ Partial Class MainForm
 
         g = Graphics.FromImage(bbmp)
         ' Clears to fully transparent so that areas with no text stay transparent after scaling.
-        g.Clear(Color.FromArgb(0, 255, 255, 255))
+        g.Clear(Color.Transparent)
         g.InterpolationMode = Mode
         If Rendersize Is Nothing = True Then
             g.DrawImage(membitmap, 0, 0, CInt(membitmap.Width / narrower), CInt(membitmap.Height / narrower))
@@ -73,7 +73,7 @@ Partial Class MainForm
         g = Graphics.FromImage(membitmap)
         ' The source is wiped before the stretched copy is drawn back, so the sharp pixels do not
         ' show through the blurred ones.
-        g.Clear(Color.FromArgb(0, 255, 255, 255))
+        g.Clear(Color.Transparent)
         g.InterpolationMode = Mode
         If Rendersize Is Nothing = True Then
             g.DrawImage(bbmp, 0, 0, (bbmp.Width * narrower), (bbmp.Height * narrower))

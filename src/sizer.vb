@@ -47,9 +47,8 @@ Public Class sizer
             Return Not Minimized
         End Get
         Set(ByVal value As Boolean)
-            ' Minimized = value = True reads as (Minimized = value) = True, so the click runs only
-            ' when the current state differs from the one requested.
-            If Minimized = value = True Then sizer_Click(New Object, New System.EventArgs)
+            ' The click runs only when the current state differs from the one requested.
+            If Minimized = value Then sizer_Click(New Object, New System.EventArgs)
         End Set
     End Property
 
@@ -72,7 +71,7 @@ Public Class sizer
 
         e.Graphics.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
 
-        Dim LGB As New Drawing2D.LinearGradientBrush(New Rectangle With {.Width = Me.Width, .Height = Me.Height, .X = 0, .Y = 0}, SystemColors.GradientActiveCaption, SystemColors.Window, LinearGradientMode.Vertical)
+        Dim LGB As New Drawing2D.LinearGradientBrush(New Rectangle(0, 0, Me.Width, Me.Height), SystemColors.GradientActiveCaption, SystemColors.Window, LinearGradientMode.Vertical)
 
         ' The gradient spans the whole control, so filling only the clip rectangle still matches
         ' on partial repaints.
