@@ -5,19 +5,11 @@ Partial Public Class MainForm
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' The Finally block makes sure the base Form is disposed even if disposing the
-        ' component container throws.
         Try
-            ' Components are released only on an explicit Dispose call. When disposing is
-            ' False the call comes from finalization, where these managed objects must not be
-            ' touched. components stays Nothing when no component on the form needed a
-            ' container.
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
         Finally
-            ' This must run on every path, or the window handle and child controls would
-            ' outlive the form.
             MyBase.Dispose(disposing)
         End Try
     End Sub
@@ -63,25 +55,13 @@ Partial Public Class MainForm
     Friend WithEvents CmbTexturePack As System.Windows.Forms.ComboBox
     Friend WithEvents Label17 As System.Windows.Forms.Label
 
-    ''' <summary>
-    ''' Dim at class level declares a Private field. These Boolean flags start as False until
-    ''' code sets them.
-    ''' </summary>
     Dim RenderPending As Boolean
     Dim doingDraw As Boolean
 
     Dim NextSave As Boolean
-    ''' <summary>
-    ''' NextFile and NextFormat start as Nothing, so reading them is only meaningful after they
-    ''' have been assigned.
-    ''' </summary>
     Dim NextFile As String
     Dim NextFormat As System.Drawing.Imaging.ImageFormat
 
-    ''' <summary>
-    ''' Dbg is Nothing until an instance is assigned, so any member access before that throws a
-    ''' NullReferenceException.
-    ''' </summary>
     Dim Dbg As Debugform
 
     Dim _isdemo As Boolean
@@ -92,10 +72,5 @@ Partial Public Class MainForm
         End Get
     End Property
 
-    ''' <summary>
-    ''' Fonts is Nothing until a Hashtable is assigned, and a lookup before that throws. A
-    ''' Hashtable holds keys and values as Object, so values read back need a cast. Reading a
-    ''' missing key returns Nothing rather than throwing.
-    ''' </summary>
     Dim Fonts As Hashtable
 End Class
